@@ -187,6 +187,7 @@ Public Class VirtualStreamTests
     <Theory>
     <InlineData("VapourFraction", 3, "Vapour Fraction Value Required")>
     <InlineData("Temperature", 4, "Temperature Value Required")>
+    <InlineData("Pressure", 7, "Pressure Value Required")>
     <InlineData("MoleFlow", 10, "Molar Flow Value Required")>
     <InlineData("MassFlow", 13, "Mass Flow Value Required")>
     <InlineData("VolFlow", 16, "Liq Vol Flow Value Required")>

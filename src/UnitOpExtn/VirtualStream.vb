@@ -472,8 +472,8 @@ VBHandler:
       Else
         Errors(8) = True
       End If
-      Errors(7) = False
       Errors(8) = False
+      Errors(9) = False
     End If
 
     If hyMoleFlow.Value = 1 Then
