@@ -134,7 +134,7 @@ Public Class VirtualStream
       hyContainer.FindVariable("enmWorksheetPly").Variable.Value = 0
       ' This skips the cache load and InputCheck below, because the cache was just set to the same
       ' defaults.
-      GoTo examples
+      GoTo ReturnVersion
 
     End If
 
@@ -186,7 +186,7 @@ Public Class VirtualStream
     'do input check
     InputCheck()
 
-examples:
+ReturnVersion:
     Return VersionID
 
 
@@ -1001,7 +1001,7 @@ VBHandler:
           Else
             Errors(3) = True
             Status = True
-            GoTo isused
+            GoTo ReturnResult
           End If
         End If
 
@@ -1015,20 +1015,20 @@ VBHandler:
               Else
                 Errors(4) = True
                 Status = True
-                GoTo isused
+                GoTo ReturnResult
               End If
 
               Errors(6) = False
             Else
               Errors(6) = True
               Status = True
-              GoTo isused
+              GoTo ReturnResult
             End If
             Errors(5) = False
           Else
             Errors(5) = True
             Status = True
-            GoTo isused
+            GoTo ReturnResult
           End If
         Else
           Errors(5) = False
@@ -1045,20 +1045,20 @@ VBHandler:
               Else
                 Errors(7) = True
                 Status = True
-                GoTo isused
+                GoTo ReturnResult
               End If
 
               Errors(9) = False
             Else
               Errors(9) = True
               Status = True
-              GoTo isused
+              GoTo ReturnResult
             End If
             Errors(8) = False
           Else
             Errors(8) = True
             Status = True
-            GoTo isused
+            GoTo ReturnResult
           End If
         End If
 
@@ -1072,20 +1072,20 @@ VBHandler:
               Else
                 Errors(10) = True
                 Status = True
-                GoTo isused
+                GoTo ReturnResult
               End If
 
               Errors(12) = False
             Else
               Errors(12) = True
               Status = True
-              GoTo isused
+              GoTo ReturnResult
             End If
             Errors(11) = False
           Else
             Errors(11) = True
             Status = True
-            GoTo isused
+            GoTo ReturnResult
           End If
         End If
 
@@ -1099,20 +1099,20 @@ VBHandler:
               Else
                 Errors(13) = True
                 Status = True
-                GoTo isused
+                GoTo ReturnResult
               End If
 
               Errors(15) = False
             Else
               Errors(15) = True
               Status = True
-              GoTo isused
+              GoTo ReturnResult
             End If
             Errors(14) = False
           Else
             Errors(14) = True
             Status = True
-            GoTo isused
+            GoTo ReturnResult
           End If
         End If
 
@@ -1126,20 +1126,20 @@ VBHandler:
               Else
                 Errors(16) = True
                 Status = True
-                GoTo isused
+                GoTo ReturnResult
               End If
 
               Errors(18) = False
             Else
               Errors(18) = True
               Status = True
-              GoTo isused
+              GoTo ReturnResult
             End If
             Errors(17) = False
           Else
             Errors(17) = True
             Status = True
-            GoTo isused
+            GoTo ReturnResult
           End If
 
         End If
@@ -1152,7 +1152,7 @@ VBHandler:
           Else
             Errors(19) = True
             Status = True
-            GoTo isused
+            GoTo ReturnResult
           End If
         End If
 
@@ -1164,7 +1164,7 @@ VBHandler:
           Else
             Errors(20) = True
             Status = True
-            GoTo isused
+            GoTo ReturnResult
           End If
         End If
 
@@ -1181,7 +1181,7 @@ VBHandler:
       End If
     End If
 
-isused:
+ReturnResult:
     If Status Then
       Return False
     Else
