@@ -210,7 +210,7 @@ VBHandler:
     If Forgetting = True Then Exit Sub
     If hyContainer.ExtensionInterface.IsIgnored = True Then Exit Sub
 
-    Dim retValue As Boolean
+    Dim AllKnown As Boolean
 
     With hyContainer
       ' Both streams are re-read on every solve, since either can be attached or removed between
@@ -599,57 +599,57 @@ VBHandler:
      hyMassFlow.Value = 1 Or hyLiqVolFlow.Value = 1 Or _
      hyEnthalpy.Value = 1 Or hyComposition.Value = 1 Then
 
-      retValue = True
+      AllKnown = True
       If hyVapourFraction.Value = 1 Then
         If HyRef.VapourFraction.IsKnown = False Or _
          HyTarget.VapourFraction.IsKnown = False Then
-          retValue = False
+          AllKnown = False
         End If
       End If
       If hyTemperature.Value = 1 Then
         If HyRef.Temperature.IsKnown = False Or _
          HyTarget.Temperature.IsKnown = False Then
-          retValue = False
+          AllKnown = False
         End If
       End If
       If hyPressure.Value = 1 Then
         If HyRef.Pressure.IsKnown = False Or _
          HyTarget.Pressure.IsKnown = False Then
-          retValue = False
+          AllKnown = False
         End If
       End If
       If hyMoleFlow.Value = 1 Then
         If HyRef.MolarFlow.IsKnown = False Or _
          HyTarget.MolarFlow.IsKnown = False Then
-          retValue = False
+          AllKnown = False
         End If
       End If
       If hyMassFlow.Value = 1 Then
         If HyRef.MassFlow.IsKnown = False Or _
          HyTarget.MassFlow.IsKnown = False Then
-          retValue = False
+          AllKnown = False
         End If
       End If
       If hyLiqVolFlow.Value = 1 Then
         If HyRef.IdealLiquidVolumeFlow.IsKnown = False Or _
          HyTarget.IdealLiquidVolumeFlow.IsKnown = False Then
-          retValue = False
+          AllKnown = False
         End If
       End If
       If hyEnthalpy.Value = 1 Then
         If HyRef.MolarEnthalpy.IsKnown = False Or _
          HyTarget.MolarEnthalpy.IsKnown = False Then
-          retValue = False
+          AllKnown = False
         End If
       End If
       If hyComposition.Value = 1 Then
         If Not (HyRef.ComponentMolarFraction.IsKnown(0) Or _
            HyTarget.ComponentMolarFraction.IsKnown(0)) Then
-          retValue = False
+          AllKnown = False
         End If
       End If
 
-      If retValue Then
+      If AllKnown Then
         hyContainer.SolveComplete()
       End If
       Errors(21) = False
