@@ -1215,32 +1215,32 @@ ReturnResult:
 
     'Get current hysys units values
 
-    Dim ThisUnitIndex As Int16
+    Dim UnitsFound As Int16
 
     For Each hyUnitSet In UnitCol
-      If ThisUnitIndex >= 7 Then Exit For
+      If UnitsFound >= 7 Then Exit For
       Select Case hyUnitSet.name
         Case "Temperature"
           TUnits = hyUnitSet.CurrentDisplayUnit.name
-          ThisUnitIndex += 1
+          UnitsFound += 1
         Case "Pressure"
           PUnits = hyUnitSet.CurrentDisplayUnit.name
-          ThisUnitIndex += 1
+          UnitsFound += 1
         Case "Delta Pressure"
           PDUnits = hyUnitSet.CurrentDisplayUnit.name
-          ThisUnitIndex += 1
+          UnitsFound += 1
         Case "Flow"
           MUnits = hyUnitSet.CurrentDisplayUnit.name
-          ThisUnitIndex += 1
+          UnitsFound += 1
         Case "Mass Flow"
           FUnits = hyUnitSet.CurrentDisplayUnit.name
-          ThisUnitIndex += 1
+          UnitsFound += 1
         Case "Liq. Vol. Flow"
           VUnits = hyUnitSet.CurrentDisplayUnit.name
-          ThisUnitIndex += 1
+          UnitsFound += 1
         Case "Molar Enthalpy"
           HUnits = hyUnitSet.CurrentDisplayUnit.name
-          ThisUnitIndex += 1
+          UnitsFound += 1
       End Select
     Next
 
