@@ -975,7 +975,7 @@ VBHandler:
   ''' missing, the target is not checked. Returns True when nothing was found missing.
   ''' </summary>
   Private Function InputCheck() As Boolean
-    Dim Status As Boolean = False
+    Dim AnyMissing As Boolean = False
     Dim ErrCount As Int16
     For ErrCount = 0 To 21
       Errors(ErrCount) = False
@@ -984,12 +984,12 @@ VBHandler:
     'Stream Input Check
     If HyRef Is Nothing Then
       Errors(1) = True
-      Status = True
+      AnyMissing = True
     Else
       Errors(1) = False
       If HyTarget Is Nothing Then
         Errors(2) = True
-        Status = True
+        AnyMissing = True
       Else
         Errors(2) = False
 
@@ -1000,7 +1000,7 @@ VBHandler:
             Errors(3) = False
           Else
             Errors(3) = True
-            Status = True
+            AnyMissing = True
             GoTo ReturnResult
           End If
         End If
@@ -1014,20 +1014,20 @@ VBHandler:
                 Errors(4) = False
               Else
                 Errors(4) = True
-                Status = True
+                AnyMissing = True
                 GoTo ReturnResult
               End If
 
               Errors(6) = False
             Else
               Errors(6) = True
-              Status = True
+              AnyMissing = True
               GoTo ReturnResult
             End If
             Errors(5) = False
           Else
             Errors(5) = True
-            Status = True
+            AnyMissing = True
             GoTo ReturnResult
           End If
         Else
@@ -1044,20 +1044,20 @@ VBHandler:
                 Errors(7) = False
               Else
                 Errors(7) = True
-                Status = True
+                AnyMissing = True
                 GoTo ReturnResult
               End If
 
               Errors(9) = False
             Else
               Errors(9) = True
-              Status = True
+              AnyMissing = True
               GoTo ReturnResult
             End If
             Errors(8) = False
           Else
             Errors(8) = True
-            Status = True
+            AnyMissing = True
             GoTo ReturnResult
           End If
         End If
@@ -1071,20 +1071,20 @@ VBHandler:
                 Errors(10) = False
               Else
                 Errors(10) = True
-                Status = True
+                AnyMissing = True
                 GoTo ReturnResult
               End If
 
               Errors(12) = False
             Else
               Errors(12) = True
-              Status = True
+              AnyMissing = True
               GoTo ReturnResult
             End If
             Errors(11) = False
           Else
             Errors(11) = True
-            Status = True
+            AnyMissing = True
             GoTo ReturnResult
           End If
         End If
@@ -1098,20 +1098,20 @@ VBHandler:
                 Errors(13) = False
               Else
                 Errors(13) = True
-                Status = True
+                AnyMissing = True
                 GoTo ReturnResult
               End If
 
               Errors(15) = False
             Else
               Errors(15) = True
-              Status = True
+              AnyMissing = True
               GoTo ReturnResult
             End If
             Errors(14) = False
           Else
             Errors(14) = True
-            Status = True
+            AnyMissing = True
             GoTo ReturnResult
           End If
         End If
@@ -1125,20 +1125,20 @@ VBHandler:
                 Errors(16) = False
               Else
                 Errors(16) = True
-                Status = True
+                AnyMissing = True
                 GoTo ReturnResult
               End If
 
               Errors(18) = False
             Else
               Errors(18) = True
-              Status = True
+              AnyMissing = True
               GoTo ReturnResult
             End If
             Errors(17) = False
           Else
             Errors(17) = True
-            Status = True
+            AnyMissing = True
             GoTo ReturnResult
           End If
 
@@ -1151,7 +1151,7 @@ VBHandler:
             Errors(19) = False
           Else
             Errors(19) = True
-            Status = True
+            AnyMissing = True
             GoTo ReturnResult
           End If
         End If
@@ -1163,7 +1163,7 @@ VBHandler:
             Errors(20) = False
           Else
             Errors(20) = True
-            Status = True
+            AnyMissing = True
             GoTo ReturnResult
           End If
         End If
@@ -1182,7 +1182,7 @@ VBHandler:
     End If
 
 ReturnResult:
-    If Status Then
+    If AnyMissing Then
       Return False
     Else
       Return True
